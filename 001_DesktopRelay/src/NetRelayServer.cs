@@ -120,7 +120,6 @@ namespace Desktop_Relay
 					canPort.StopBits = StopBits.One;
 					canPort.Handshake = Handshake.None;
 					canPort.Parity = Parity.None;
-					canPort.DiscardNull = false;
 					canPort.PortName = My.MySettingsProperty.Settings.CANPortName;
 					canPort.Open();
 					this.USBConnected = true;
