@@ -104,6 +104,18 @@ namespace Desktop_Relay.Tests
 		}
 
 		[Fact]
+		public void StartsListeningAndStopsOnClose()
+		{
+			form.Show();
+			Assert.Equal("CAN Relay1.0", form.Text);
+			Assert.Equal("H", Read(heartBeat.Read, 1));
+			new TcpClient("127.0.0.1", 13000).Close();
+			form.Close();
+			Assert.False(form.HeartBeatPort.IsOpen);
+			Assert.Throws<SocketException>(() => new TcpClient("127.0.0.1", 13000));
+		}
+
+		[Fact]
 		public void CanPortIsTriedAgainUntilItOpens()
 		{
 			File.Delete("COM3");
