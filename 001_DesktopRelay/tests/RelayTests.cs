@@ -85,6 +85,7 @@ namespace Desktop_Relay.Tests
 				Assert.True(form.PCOpen.Checked);
 				Assert.True(form.CANOpen.Checked);
 			}
+			Assert.True(Pump(() => !form.PCOpen.Checked));
 		}
 
 		[Fact]
@@ -113,6 +114,18 @@ namespace Desktop_Relay.Tests
 			form.Close();
 			Assert.False(form.HeartBeatPort.IsOpen);
 			Assert.Throws<SocketException>(() => new TcpClient("127.0.0.1", 13000));
+		}
+
+		[Fact]
+		public void HeartBeatPortIsTriedAgainUntilItOpens()
+		{
+			form.HeartBeatPort.PortName = "HB2";
+			File.Delete("HB2");
+			form.Show();
+			Pump(() => false, 1);
+			var heartBeat2 = Device("HB2");
+			Assert.True(Pump(() => heartBeat2.BytesToRead > 0));
+			Assert.Equal("H", heartBeat2.ReadExisting());
 		}
 
 		[Fact]
