@@ -28,14 +28,13 @@ Public Class Main
 
         RunningProcesses = System.Diagnostics.Process.GetProcesses
 
-        'First check if a WELMELIO program is running; if so, kill it
-        'and wait until it has exited
+        'First check if a WELMELIO program is running; if so, kill every one
+        'and wait until they have exited
         FileFound = False
         For Each aProcess In RunningProcesses
             If aProcess.ProcessName = "WELMELIO APP" Then
                 aProcess.Kill()
                 FileFound = True
-                Exit For 'ouside of loop
             End If
         Next
         If FileFound Then
