@@ -185,6 +185,7 @@ namespace Desktop_Relay
 					catch (Exception ex)
 					{
 						Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly, null);
+						this.LANClient.Close();
 					}
 					this.LanConnected = false;
 				}
@@ -211,7 +212,7 @@ namespace Desktop_Relay
 					}
 				}
 				Console.Write("TX Task Connected to LAN and USB ");
-				while (!this.Stopping)
+				while (!this.Stopping && this.USBConnected)
 				{
 					try
 					{
@@ -225,7 +226,12 @@ namespace Desktop_Relay
 								byte b;
 								do
 								{
-									b = (byte)canPort.ReadByte();
+									int read = canPort.ReadByte();
+									if (read == -1)
+									{
+										throw new EndOfStreamException();
+									}
+									b = (byte)read;
 									array3[num] = b;
 									num++;
 								}
@@ -233,7 +239,7 @@ namespace Desktop_Relay
 								this.Write(array3, num);
 								Globals.GC2PCCount += num;
 							}
-							catch (Exception)
+							catch (TimeoutException)
 							{
 							}
 							canPort = null;
@@ -258,6 +264,7 @@ namespace Desktop_Relay
 						Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly, null);
 					}
 					this.LanConnected = false;
+					this.USBConnected = false;
 				}
 			}
 			catch (SocketException ex)

@@ -89,6 +89,24 @@ namespace Desktop_Relay.Tests
 		}
 
 		[Fact]
+		public void CanDeviceGoingAwayEndsTheSessionAndShowsTheCanLinkDown()
+		{
+			Device("COM3");
+			form.Show();
+			using (var client = new TcpClient("127.0.0.1", 13000))
+			{
+				Assert.True(Pump(() => form.PCOpen.Checked && form.CANOpen.Checked));
+				var can = socats.Last();
+				can.Kill();
+				socats.Remove(can);
+				var stream = client.GetStream();
+				stream.ReadTimeout = 10000;
+				Assert.Equal(0, stream.Read(new byte[1], 0, 1));
+				Assert.True(Pump(() => !form.CANOpen.Checked));
+			}
+		}
+
+		[Fact]
 		public void ReturnToGcAppStopsTheRelayAndStartsTheGcApp()
 		{
 			form.Show();
