@@ -87,7 +87,7 @@ Public Class Main
                     'We now have an array of version information that needs to be compared to the current version
                     gnu_ver = curr_ver
                     For ver_index = 0 To file_cnt - 1
-                        If file_values(ver_index) > gnu_ver Then
+                        If New Version(file_values(ver_index)) > New Version(gnu_ver) Then
                             gnu_ver = file_values(ver_index)
                         End If
                     Next
@@ -147,7 +147,7 @@ Public Class Main
             Dim myFileVersion As FileVersionInfo
             myFileVersion = FileVersionInfo.GetVersionInfo(update_path & "bin\WELMELIO APP.exe")
             'If we found a newer WELMELIO APP.exe then check whether the current one is running
-            If myFileVersion.FileVersion > curr_ver Then
+            If New Version(myFileVersion.FileVersion) > New Version(curr_ver) Then
 
                 'Check to see if it's running
                 Dim temp_procs() As System.Diagnostics.Process
@@ -159,7 +159,6 @@ Public Class Main
                         Label4.Visible = True
                         temp_process.Kill()
                         app_running_flg = True
-                        Exit For
                     End If
                 Next
             End If
@@ -257,9 +256,13 @@ Public Class Main
             Label5.Text = "Press EXIT when ready"
             Label5.Visible = True
             ButtonExit.Visible = True
-            'We are done, end the program 
-            End
 
+        Else
+            Label4.Text = "There is no WELMELIO APP.exe in " & update_path & "bin"
+            Label4.Visible = True
+            Label5.Text = "Press EXIT when ready"
+            Label5.Visible = True
+            ButtonExit.Visible = True
         End If
 
     End Sub
