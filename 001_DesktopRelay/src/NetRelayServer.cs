@@ -1,9 +1,6 @@
 using System;
-using System.Diagnostics;
 using System.Net.Sockets;
-using System.Runtime.CompilerServices;
 using System.Threading;
-using Microsoft.VisualBasic.CompilerServices;
 using Microsoft.VisualBasic;
 using System.IO.Ports;
 using System.Net;
@@ -17,8 +14,6 @@ namespace Desktop_Relay
 		public bool LanConnected;
 
 		public bool USBConnected;
-
-		private NetRelayServer.MessageReadyEventHandler MessageReadyEvent;
 
 		private Thread RecvTask;
 
@@ -44,37 +39,20 @@ namespace Desktop_Relay
 			this.CanPort = new SerialPort();
 		}
 
-		public event NetRelayServer.MessageReadyEventHandler MessageReady
-		{
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			[DebuggerNonUserCode]
-			add
-			{
-				this.MessageReadyEvent += value;
-			}
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			[DebuggerNonUserCode]
-			remove
-			{
-				this.MessageReadyEvent -= value;
-			}
-		}
+		public event NetRelayServer.MessageReadyEventHandler MessageReady;
 
 		public void Start()
 		{
 			try
 			{
-				int num = 13000;
-				this.ConnectionListener = new TcpListener(IPAddress.Any, num);
+				this.ConnectionListener = new TcpListener(IPAddress.Any, 13000);
 				this.ConnectionListener.Start();
-				Thread recvTask = this.RecvTask;
-				recvTask.Priority = ThreadPriority.Normal;
-				recvTask.Name = "CAN NET LISTENER";
-				recvTask.Start();
-				Thread sendTask = this.SendTask;
-				sendTask.Priority = ThreadPriority.Normal;
-				sendTask.Name = "USB Listener";
-				sendTask.Start();
+				this.RecvTask.Priority = ThreadPriority.Normal;
+				this.RecvTask.Name = "CAN NET LISTENER";
+				this.RecvTask.Start();
+				this.SendTask.Priority = ThreadPriority.Normal;
+				this.SendTask.Name = "USB Listener";
+				this.SendTask.Start();
 			}
 			catch (Exception ex)
 			{
@@ -112,16 +90,15 @@ namespace Desktop_Relay
 		{
 			if (!this.USBConnected)
 			{
-				SerialPort canPort = this.CanPort;
 				try
 				{
-					canPort.BaudRate = 115200;
-					canPort.DataBits = 8;
-					canPort.StopBits = StopBits.One;
-					canPort.Handshake = Handshake.None;
-					canPort.Parity = Parity.None;
-					canPort.PortName = My.MySettingsProperty.Settings.CANPortName;
-					canPort.Open();
+					this.CanPort.BaudRate = 115200;
+					this.CanPort.DataBits = 8;
+					this.CanPort.StopBits = StopBits.One;
+					this.CanPort.Handshake = Handshake.None;
+					this.CanPort.Parity = Parity.None;
+					this.CanPort.PortName = My.MySettingsProperty.Settings.CANPortName;
+					this.CanPort.Open();
 					this.USBConnected = true;
 					Globals.GC2PCCount = 0;
 					Globals.PC2GCCount = 0;
@@ -129,7 +106,6 @@ namespace Desktop_Relay
 				catch (Exception)
 				{
 				}
-				canPort = null;
 			}
 			return this.USBConnected;
 		}
@@ -159,13 +135,13 @@ namespace Desktop_Relay
 					Globals.PC2GCCount = 0;
 					try
 					{
-						byte[] array = new byte[2];
+						byte[] buffer = new byte[2];
 						while (!this.Stopping)
 						{
-							array[0] = this.BReader.ReadByte();
-							this.CanPort.Write(array, 0, 1);
+							buffer[0] = this.BReader.ReadByte();
+							this.CanPort.Write(buffer, 0, 1);
 							Globals.PC2GCCount++;
-							Console.Write(array[0].ToString("x") + " ");
+							Console.Write(buffer[0].ToString("x") + " ");
 						}
 					}
 					catch (EndOfStreamException)
@@ -194,9 +170,6 @@ namespace Desktop_Relay
 			{
 				Console.WriteLine("SocketException: {0}", ex);
 			}
-			finally
-			{
-			}
 		}
 
 		public void NetTx()
@@ -218,31 +191,29 @@ namespace Desktop_Relay
 					{
 						while (!this.Stopping)
 						{
-							SerialPort canPort = this.CanPort;
-							byte[] array3 = new byte[1501];
-							int num = 0;
+							byte[] piece = new byte[1501];
+							int count = 0;
 							try
 							{
 								byte b;
 								do
 								{
-									int read = canPort.ReadByte();
+									int read = this.CanPort.ReadByte();
 									if (read == -1)
 									{
 										throw new EndOfStreamException();
 									}
 									b = (byte)read;
-									array3[num] = b;
-									num++;
+									piece[count] = b;
+									count++;
 								}
-								while (num <= 15 & b != 10);
-								this.Write(array3, num);
-								Globals.GC2PCCount += num;
+								while (count <= 15 & b != 10);
+								this.Write(piece, count);
+								Globals.GC2PCCount += count;
 							}
 							catch (TimeoutException)
 							{
 							}
-							canPort = null;
 						}
 					}
 					catch (EndOfStreamException)
@@ -270,9 +241,6 @@ namespace Desktop_Relay
 			catch (SocketException ex)
 			{
 				Console.WriteLine("SocketException: {0}", ex);
-			}
-			finally
-			{
 			}
 			Console.WriteLine("\rTx Session Down");
 		}
@@ -311,7 +279,7 @@ namespace Desktop_Relay
 				{
 
 					this.BWriter.Write(bytes, 0, n);
-					Console.WriteLine("Writing " + Conversions.ToString(n) + " bytes");
+					Console.WriteLine("Writing " + n.ToString() + " bytes");
 				}
 				catch (EndOfStreamException)
 				{
