@@ -214,11 +214,11 @@ namespace Desktop_Relay
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set {
 				if (_PacketTimer != null) {
-					_PacketTimer.Tick -= Timer1_Tick;
+					_PacketTimer.Tick -= PacketTimer_Tick;
 				}
 				_PacketTimer = value;
 				if (_PacketTimer != null) {
-					_PacketTimer.Tick += Timer1_Tick;
+					_PacketTimer.Tick += PacketTimer_Tick;
 				}
 			}
 		}
@@ -293,11 +293,11 @@ namespace Desktop_Relay
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set {
 				if (_AppTimer != null) {
-					_AppTimer.Tick -= AppTimer_Tick_1;
+					_AppTimer.Tick -= AppTimer_Tick;
 				}
 				_AppTimer = value;
 				if (_AppTimer != null) {
-					_AppTimer.Tick += AppTimer_Tick_1;
+					_AppTimer.Tick += AppTimer_Tick;
 				}
 			}
 		}

@@ -54,8 +54,7 @@ namespace Desktop_Relay
 			entry = Dns.GetHostByName(hostname);
 			addlist = entry.AddressList;
 
-			ver = addlist[0].ToString();
-			lblIP.Text = ver;
+			lblIP.Text = addlist[0].ToString();
 
 			try {
 				HeartBeatPort.Open();
@@ -89,13 +88,13 @@ namespace Desktop_Relay
 
 		}
 
-		private void Timer1_Tick(object sender, EventArgs e)
+		private void PacketTimer_Tick(object sender, EventArgs e)
 		{
 			try {
 				// The displayed GC count is the raw count divided by 15 and rounded, e.g. 45 shows
 				// as 3.
-				lblGC.Text = Convert.ToInt32(Math.Round(Convert.ToDouble(Globals.GC2PCCount) / 15)).ToString();
-				lblPC.Text = Convert.ToString(Globals.PC2GCCount);
+				lblGC.Text = ((int)Math.Round(Globals.GC2PCCount / 15.0)).ToString();
+				lblPC.Text = Globals.PC2GCCount.ToString();
 
 				if (Net.LanConnected) {
 					PCOpen.Checked = true;
@@ -157,24 +156,17 @@ namespace Desktop_Relay
 		private Int32 found_cnt;
 
 
-		private void AppTimer_Tick_1(object sender, EventArgs e)
+		private void AppTimer_Tick(object sender, EventArgs e)
 		{
 			// The timer is stopped while the process list is scanned, so a slow scan cannot let
 			// ticks overlap; it is restarted at the end.
 			AppTimer.Enabled = false;
 			bool found = false;
-			Process p1;
 			string str;
 			Process[] pList = Process.GetProcesses();
 
-			p1 = null;
-
-
-
 			foreach (Process p in pList) {
-				p1 = p;
-
-				str = p1.MainWindowTitle;
+				str = p.MainWindowTitle;
 
 				if (str.StartsWith("GC")) {
 					found = true;
