@@ -33,7 +33,6 @@ Public Class Main
         Dim index As Integer
         Dim ver_index As Integer
         Dim temp_array() As String
-        Dim temp_str As String
         Dim file_name As String
 
         'Get the current version of the installed WELMELIO APP
@@ -54,7 +53,7 @@ Public Class Main
                 drives(index).IsReady Then
 
                 Label2.Visible = False
-                Label3.Text = "Drive " & drives(index).Name.ToString & " appears to have update information."
+                Label3.Text = "Drive " & drives(index).Name & " appears to have update information."
                 Label3.Visible = True
 
                 delay_one_second()
@@ -78,9 +77,7 @@ Public Class Main
                     For Each file_name In My.Computer.FileSystem.GetDirectories(update_path, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, STAR)
                         System.Windows.Forms.Application.DoEvents()
                         'Gather just the last field (version) information for our array
-                        temp_str = file_name
-                        ReDim temp_array(0)
-                        temp_array = Split(temp_str, SLASH)
+                        temp_array = Split(file_name, SLASH)
                         file_values(ver_index) = temp_array(3)
                         ver_index = ver_index + 1
                     Next
@@ -125,7 +122,6 @@ Public Class Main
         Dim app_running_flg As Boolean
         Dim temp_process As System.Diagnostics.Process
         Dim monitor_process() As System.Diagnostics.Process
-        Dim index As Integer
         'So the user has decided they want to update, there are a couple of things we have to do here.
         '1)  First find out if the WELMELIO APP is currently running.  If it is running we will three things,
         '    we will post that we have to kill the currently running version of WELMELIO APP.  Kill the WELMELIO APP
@@ -211,9 +207,7 @@ Public Class Main
             For Each file_name As String In My.Computer.FileSystem.GetDirectories(update_path, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, Star)
                 System.Windows.Forms.Application.DoEvents()
                 'Gather just the folder name
-                temp_str = file_name
-                ReDim temp_array(0)
-                temp_array = Split(temp_str, BackSlash)
+                temp_array = Split(file_name, BackSlash)
                 folderName = temp_array(UBound(temp_array))
                 'Does this path exist ?
                 If Not System.IO.Directory.Exists(SOLROTIA_FOLDER & folderName) Then
@@ -222,7 +216,6 @@ Public Class Main
 
                 'Now for all the files in this directory copy them over
                 For Each temp_str In My.Computer.FileSystem.GetFiles(file_name, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, Star)
-                    ReDim temp_array(0)
                     temp_array = Split(temp_str, BackSlash)
                     'Collect the file name
                     fileName = temp_array(UBound(temp_array))
