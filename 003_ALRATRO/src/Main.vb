@@ -18,7 +18,7 @@ Public Class Main
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim RunningProcesses As System.Diagnostics.Process()
 
-        Dim FileFound As Boolean 'used as process control flag
+        Dim ProcessFound As Boolean 'used as process control flag
 
         Dim aProcess As System.Diagnostics.Process
 
@@ -30,23 +30,23 @@ Public Class Main
 
         'First check if a WELMELIO program is running; if so, kill every one
         'and wait until they have exited
-        FileFound = False
+        ProcessFound = False
         For Each aProcess In RunningProcesses
             If aProcess.ProcessName = "WELMELIO APP" Then
                 aProcess.Kill()
-                FileFound = True
+                ProcessFound = True
             End If
         Next
-        If FileFound Then
+        If ProcessFound Then
             ' Kill returns before the process is gone, so poll until no process named WELMELIO APP
             ' remains.
-            Do While FileFound 'waiting loop
+            Do While ProcessFound 'waiting loop
                 System.Windows.Forms.Application.DoEvents()
-                FileFound = False
+                ProcessFound = False
                 RunningProcesses = System.Diagnostics.Process.GetProcesses
                 For Each aProcess In RunningProcesses
                     If aProcess.ProcessName = "WELMELIO APP" Then
-                        FileFound = True
+                        ProcessFound = True
                     End If
                 Next
             Loop 'waiting loop
@@ -54,9 +54,9 @@ Public Class Main
         End If
 
         System.Diagnostics.Process.Start(WELMELIO_APP)
-        FileFound = False
+        ProcessFound = False
 
-        ' FileFound stays False here, so only End leaves this loop.
+        ' ProcessFound stays False here, so only End leaves this loop.
         Do 'Shut down loop
             System.Windows.Forms.Application.DoEvents()
             RunningProcesses = System.Diagnostics.Process.GetProcesses
@@ -78,7 +78,7 @@ Public Class Main
                 End If
             Next
             delay_one_second()
-        Loop Until FileFound 'end shut down loop
+        Loop Until ProcessFound 'end shut down loop
     End Sub
 
     Private Sub GeneralTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneralTimer.Tick
